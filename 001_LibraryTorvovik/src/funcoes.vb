@@ -162,6 +162,7 @@ Public Class funcoes
 
             TamanhoTexto = Len(ctTexto)
             TamanhoEspacos = (ctTamanho - TamanhoTexto) / 2
+            Retorno = Space(TamanhoEspacos) & ctTexto
             Return Retorno
 
         Catch ex As Exception
@@ -181,6 +182,7 @@ Public Class funcoes
 
             TamanhoTexto = Len(ctTexto)
             TamanhoEspacos = (ctTamanho - TamanhoTexto)
+            Retorno = StrDup(TamanhoEspacos, If(Pontilhado <> 0, "."c, " "c)) & ctTexto
             Return Retorno
 
         Catch ex As Exception

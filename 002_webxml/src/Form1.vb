@@ -532,7 +532,7 @@ Public Class Form1
                         strmStream.Close()
                         strmStream.Dispose()
                         Try
-                            vret2 = enviaxml.operinfo("autentica", pastaweb, fi.Name.ToString)
+                            vret2 = enviaxml.operinfo("autentica", loginweb, fi.Name.ToString)
                             If vret2 <> "" Then
                                 Dim fiori As New System.IO.FileInfo(fi.Name.ToString())
                                 If fi.Length = CInt(vret2) Then
