@@ -105,7 +105,10 @@ Public Class Componentes
                     ' on both branches.
                     Controle.Mask = ""
                     If .Text <> String.Empty Then
+                        Dim Digitado As String = .Text
+                        ' Mono's MaskedTextBox drops the text when the mask changes, so it is put back.
                         Controle.Mask = Mascara
+                        .Text = Digitado
                         If Not IsDate(.Text) Then
                             MsgBox("Valor informado inválido! Deve ser uma data válida, digite novamente.", MsgBoxStyle.Information, "Informação ao usuário")
                             .Text = ValorPadrao

@@ -1,0 +1,4 @@
+CREATE TABLE IF NOT EXISTS operadores (
+    codigo VARCHAR(10) PRIMARY KEY,
+    nome VARCHAR(60) NOT NULL
+);
