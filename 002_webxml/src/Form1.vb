@@ -193,7 +193,8 @@ Public Class Form1
                 Dim lt As String = ""
                 If v(0) <> vbNullString Then
                     If CInt(v(0)) = 9 Then
-                        If File.Exists("C:\Windows\sdsjpt.sds") Then
+                        ' Dir, unlike File.Exists, finds this path under Mono's MONO_IOMAP too.
+                        If Dir("C:\Windows\sdsjpt.sds") <> "" Then
                             Dim re As System.IO.StreamReader = New System.IO.StreamReader("C:\Windows\sdsjpt.sds")
                             Do While re.EndOfStream = False
                                 lt = re.ReadLine()
