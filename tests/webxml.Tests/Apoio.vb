@@ -5,6 +5,15 @@ Module Apoio
     Public ReadOnly Pasta As String = AppDomain.CurrentDomain.BaseDirectory
     Public ReadOnly RaizFtp As String = Environment.GetEnvironmentVariable("WEBXML_FTP_ROOT")
 
+    Sub New()
+        ' Mono reads My.Settings from the config of the program that started the process, which in
+        ' the test host is not app.config (webxml.Tests.exe.config), so its addresses are handed on
+        ' once, before any test starts a form.
+        For Each Valor As XElement In XDocument.Load(Path.Combine(Pasta, "webxml.Tests.exe.config")).Descendants("setting")
+            webxml.My.MySettings.Default(Valor.@name) = Valor.<value>.Value
+        Next
+    End Sub
+
     ''' <summary>
     ''' Args: the form (Form1 or Form2), then "control=text" to type, or a button to click. Gives 1
     ''' when it gets to its end, that is, when nothing ended the program.
@@ -27,11 +36,6 @@ Module Apoio
 
     ''' <summary>A new working folder with a C:\Windows folder for the start counter.</summary>
     Function NovaPasta() As String
-        ' Mono reads My.Settings from the config of the program that started the process, which in
-        ' the test host is not app.config (webxml.Tests.exe.config), so its addresses are handed on.
-        For Each Valor As XElement In XDocument.Load(Path.Combine(Pasta, "webxml.Tests.exe.config")).Descendants("setting")
-            webxml.My.MySettings.Default(Valor.@name) = Valor.<value>.Value
-        Next
         Dim Nova As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(Nova, "C:", "Windows"))
         Environment.CurrentDirectory = Nova

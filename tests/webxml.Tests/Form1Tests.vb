@@ -13,8 +13,18 @@ Public Class Form1Tests
         Dim Trabalho As String = NovaPasta()
         Directory.CreateDirectory("xml")
         Directory.CreateDirectory("canc")
-        File.WriteAllText("configxml.txt", Empresa & "#1#url#login#xsenha#" & Path.Combine(Trabalho, "xml") & "#" & Path.Combine(Trabalho, "canc") & vbNewLine)
+        GravarConfig(Empresa, Trabalho)
         Return Trabalho
+    End Function
+
+    ''' <summary>configxml.txt as the setup leaves it, before opergrupo renews it.</summary>
+    Private Shared Sub GravarConfig(ByVal Empresa As String, ByVal Trabalho As String)
+        File.WriteAllText("configxml.txt", Empresa & "#1#url#login#xsenha#" & Path.Combine(Trabalho, "xml") & "#" & Path.Combine(Trabalho, "canc") & vbNewLine)
+    End Sub
+
+    ''' <summary>The first line of configxml.txt once opergrupo renewed it for the main company.</summary>
+    Private Shared Function Renovada(ByVal Trabalho As String, ByVal Cancelados As String) As String
+        Return Cnpj & "#1#ftp://127.0.0.1:2121#empresa1#987vzl#" & Path.Combine(Trabalho, "xml") & "#" & Path.Combine(Trabalho, Cancelados)
     End Function
 
     <Fact>
@@ -22,8 +32,7 @@ Public Class Form1Tests
         Dim Trabalho As String = Configurada(Cnpj)
         Using Janela As New webxml.Form1
             Janela.Show()
-            Assert.Equal(Cnpj & "#1#ftp://127.0.0.1:2121#empresa1#987vzl#" & Path.Combine(Trabalho, "xml") & "#" & Path.Combine(Trabalho, "canc"),
-                         PrimeiraLinha("configxml.txt"))
+            Assert.Equal(Renovada(Trabalho, "canc"), PrimeiraLinha("configxml.txt"))
             Assert.Equal("ftp123", Janela.txtsenha.Text)
             Assert.False(Janela.txtcnpj.Enabled Or Janela.txtsenha.Enabled Or Janela.gravar.Enabled)
             Assert.True(Janela.btnmais.Enabled)
@@ -74,8 +83,7 @@ Public Class Form1Tests
         Executar(Trabalho, "Form1", "txtcnpj=" & Cnpj, "pxml=" & Path.Combine(Trabalho, "xml"), "pxmlcanc=" & Path.Combine(Trabalho, "xml"), "gravar")
         Try
             Assert.True(Esperar(Function() PrimeiraLinha(Path.Combine(Trabalho, "configxml.txt")).Contains("ftp://127.0.0.1:2121"), 30))
-            Assert.Equal(Cnpj & "#1#ftp://127.0.0.1:2121#empresa1#987vzl#" & Path.Combine(Trabalho, "xml") & "#" & Path.Combine(Trabalho, "xml"),
-                         PrimeiraLinha(Path.Combine(Trabalho, "configxml.txt")))
+            Assert.Equal(Renovada(Trabalho, "xml"), PrimeiraLinha(Path.Combine(Trabalho, "configxml.txt")))
         Finally
             EncerrarReinicio()
         End Try
@@ -144,7 +152,7 @@ Public Class Form1Tests
             Assert.True(webxml.My.Forms.Form2.Visible)
             webxml.My.Forms.Form2.Close()
         End Using
-        File.WriteAllText("configxml.txt", Cnpj & "#1#url#login#xsenha#" & Path.Combine(Trabalho, "xml") & "#" & Path.Combine(Trabalho, "canc") & vbNewLine)
+        GravarConfig(Cnpj, Trabalho)
         Executar(Trabalho, "Form2", "btngravar")
         Try
             Assert.True(Esperar(Function() PrimeiraLinha(Path.Combine(Trabalho, "configxml.txt")).Contains("ftp://127.0.0.1:2121"), 30))
