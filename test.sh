@@ -11,7 +11,7 @@ if [ -n "$missing" ]; then
     apt-get update -q && DEBIAN_FRONTEND=noninteractive apt-get install -y -q $missing > /dev/null || exit 1
 fi
 work=$(mktemp -d)
-trap 'kill $xvfb $stubs $(cat "$work/db/mariadb.pid" 2> /dev/null) 2> /dev/null; pkill -f "/webxml\.exe"; rm -rf "$work"' EXIT
+trap 'kill $xvfb $stubs $(cat "$work/db/mariadb.pid" 2> /dev/null) 2> /dev/null; pkill -f "$here/tests/webxml\.Tests/bin/.*/webxml\.exe"; rm -rf "$work"' EXIT
 export DISPLAY=:77 MONO_IOMAP=all WEBXML_FTP_ROOT="$work/ftp"
 Xvfb :77 -screen 0 1024x768x24 > /dev/null 2>&1 & xvfb=$!
 /usr/bin/python3 "$here/stubs/servers.py" "$work/ftp" > "$work/stubs.log" 2>&1 & stubs=$!

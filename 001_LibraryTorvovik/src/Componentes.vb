@@ -104,7 +104,9 @@ Public Class Componentes
                     ' empty, so the empty test is made with the mask removed. The mask is put back
                     ' on both branches.
                     Controle.Mask = ""
-                    If .Text <> String.Empty Then
+                    ' Mono keeps the prompt characters and the literals here, so the field counts as
+                    ' typed in once it holds a digit.
+                    If .Text Like "*#*" Then
                         Dim Digitado As String = .Text
                         ' Mono's MaskedTextBox drops the text when the mask changes, so it is put back.
                         Controle.Mask = Mascara

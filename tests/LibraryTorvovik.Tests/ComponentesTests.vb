@@ -37,6 +37,10 @@ Public Class ComponentesTests
     <Fact>
     Public Sub CampoDeDataComMascara()
         Using J As New Janelas, Campo As New MaskedTextBox("00/00/0000")
+            Comp.MskEditDataValida(Campo, "01/01/2026")
+            Assert.Empty(J.Titulos)
+            Assert.Equal(0, Campo.MaskedTextProvider.AssignedEditPositionCount)
+            Assert.Equal("00/00/0000", Campo.Mask)
             Campo.Text = "01022024"
             Comp.MskEditDataValida(Campo)
             Assert.Equal("01/02/2024", Campo.Text)
