@@ -104,8 +104,7 @@ Public Class Componentes
                     ' empty, so the empty test is made with the mask removed. The mask is put back
                     ' on both branches.
                     Controle.Mask = ""
-                    ' Mono keeps the prompt characters and the literals here, so the field counts as
-                    ' typed in once it holds a digit.
+                    ' Mono keeps the prompt characters here, so an untouched field is one without a digit.
                     If .Text Like "*#*" Then
                         Dim Digitado As String = .Text
                         ' Mono's MaskedTextBox drops the text when the mask changes, so it is put back.
