@@ -42,6 +42,9 @@ Public Class Componentes
                         Exit For
                     End If
                 Next i
+                ' With no match nothing stays selected. A bound combo moved off an item takes -1
+                ' only the second time.
+                If i = Controle.Items.Count Then Controle.SelectedIndex = -1 : Controle.SelectedIndex = -1
                 If Focar Then Controle.Focus()
             End If
         Catch ex As Exception

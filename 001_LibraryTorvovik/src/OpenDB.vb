@@ -241,7 +241,8 @@ Public Class OpenDB
             End With
 
             Dim drDados As OdbcDataReader
-            drDados = cmdComando.ExecuteReader()
+            ' Unless kept open, the connection stays open for the reader and closes with it.
+            drDados = cmdComando.ExecuteReader(If(pPermacerAberto, CommandBehavior.Default, CommandBehavior.CloseConnection))
             Return drDados
 
         Catch ex As Exception
@@ -249,7 +250,7 @@ Public Class OpenDB
             Return Nothing
 
         Finally
-            If pPermacerAberto = False Then
+            If pPermacerAberto = False And IsNothing(GetDataReader) Then
                 FecharConexao()
             End If
         End Try

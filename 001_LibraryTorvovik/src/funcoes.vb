@@ -202,9 +202,9 @@ Public Class funcoes
         Try
             Texto = Caracteres
             For i = 1 To Len(Texto)
-                ' The loop variable is reused as the match position. Each pass searches again from
-                ' the start, and the loop ends when no match is left.
-                i = InStr(1, Texto, Procura, CompareMethod.Text)
+                ' The loop variable is reused as the match position. Each pass searches on from
+                ' the one after the last match, and the loop ends when no match is left.
+                i = InStr(i, Texto, Procura, CompareMethod.Text)
                 If i <= 0 Then Exit For
                 Mid(Texto, i, Len(Troca)) = Troca
             Next i
@@ -291,7 +291,7 @@ Public Class funcoes
             Try
                 ' The mask is inserted without quotes, so it must already be written as a valid
                 ' SQL argument.
-                Return "Format(" & txtCampoData & ", " & MascaraData & ") AS " & AliasName
+                Return "DATE_FORMAT(" & txtCampoData & ", " & MascaraData & ") AS " & AliasName
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Falha na função 'FormatarCampoDataSQL'")
                 Return ""
@@ -303,9 +303,9 @@ Public Class funcoes
     End Function
 
     ''' <summary>
-    ''' Each result value is typed by its text: numbers go in bare, dates between #, anything else
-    ''' in single quotes. Condição is inserted as given. For example, (x&gt;1, 5, abc) on ACCESS
-    ''' gives IIF(x&gt;1,5,'abc').
+    ''' Each result value is typed by its text: numbers go in bare, dates between # (in single
+    ''' quotes on MYSQL, where # starts a comment), anything else in single quotes. Condição is
+    ''' inserted as given. For example, (x&gt;1, 5, abc) on ACCESS gives IIF(x&gt;1,5,'abc').
     ''' </summary>
     Function FormatarCondicaoSQL(ByVal Condição As String, ByVal ValorVerdade As String, ByVal ValorFalso As String, ByVal FontedeDados As String) As String
 
@@ -343,14 +343,14 @@ Public Class funcoes
                 If IsNumeric(ValorVerdade) = True Then
                     SQLIf = SQLIf & ValorVerdade & ","
                 ElseIf IsDate(ValorVerdade) = True Then
-                    SQLIf = SQLIf & "#" & ValorVerdade & "#" & ","
+                    SQLIf = SQLIf & "'" & ValorVerdade & "'" & ","
                 Else
                     SQLIf = SQLIf & "'" & ValorVerdade & "',"
                 End If
                 If IsNumeric(ValorFalso) = True Then
                     SQLIf = SQLIf & ValorFalso & ")"
                 ElseIf IsDate(ValorFalso) = True Then
-                    SQLIf = SQLIf & "#" & ValorFalso & "#)"
+                    SQLIf = SQLIf & "'" & ValorFalso & "')"
                 Else
                     SQLIf = SQLIf & "'" & ValorFalso & "')"
                 End If
@@ -437,6 +437,7 @@ Public Class funcoes
             ' Length and repeated-digit failures return False silently. Only a check-digit
             ' mismatch shows a message and moves focus.
             If w_CPF.Trim.Length = 11 Then
+                If w_CPF = "00000000000" Then Return False
                 If w_CPF = "11111111111" Then Return False
                 If w_CPF = "22222222222" Then Return False
                 If w_CPF = "33333333333" Then Return False

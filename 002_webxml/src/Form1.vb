@@ -342,7 +342,7 @@ Public Class Form1
                 Exit For
             Next
         Catch ex As Exception
-            arquivosenviados = ex.Message
+            arquivoscandest = ex.Message
         End Try
     End Sub
     Private Sub gravar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles gravar.Click
@@ -554,7 +554,7 @@ Public Class Form1
                         Exit For
                     Next
                 Catch ex As Exception
-                    arquivosenviados = ex.Message
+                    arquivoscandest = ex.Message
                 End Try
             Loop
             res5.Close()

@@ -38,6 +38,9 @@ Public Class FuncoesTests
         Assert.Equal(".....abc", Varias.AlinharDireitaTexto("abc", 8, 1))
         Assert.Equal("a/b/c", Varias.TrocaChar("a-b-c", "-", "/"))
         Assert.Equal("xbx", Varias.TrocaChar("xAx", "a", "b"))
+        Dim Caixa As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() Varias.TrocaChar("aXa", "a", "A"))
+        Assert.True(Caixa.Wait(5000))
+        Assert.Equal("AXA", Caixa.Result)
     End Sub
 
     <Fact>
@@ -57,9 +60,9 @@ Public Class FuncoesTests
         Assert.Equal("Format(valor, 2) AS v", Varias.FormatarCampoValorSQL("valor", "v", "#,##0.00", "MYSQL"))
         Assert.Equal("Format(valor, 0) AS v", Varias.FormatarCampoValorSQL("valor", "v", "#,##0", "MYSQL"))
         Assert.Equal("Format(data, 'dd/mm/yyyy') AS d", Varias.FormatarCampoDataSQL("data", "d", "dd/mm/yyyy", "ACCESS"))
-        Assert.Equal("Format(data, '%d/%m/%Y') AS d", Varias.FormatarCampoDataSQL("data", "d", "'%d/%m/%Y'", "MYSQL"))
+        Assert.Equal("DATE_FORMAT(data, '%d/%m/%Y') AS d", Varias.FormatarCampoDataSQL("data", "d", "'%d/%m/%Y'", "MYSQL"))
         Assert.Equal("IIF(x>1,5,'abc')", Varias.FormatarCondicaoSQL("x>1", "5", "abc", "ACCESS"))
-        Assert.Equal("IF(x>1,'abc',#2024-03-15#)", Varias.FormatarCondicaoSQL("x>1", "abc", "2024-03-15", "MYSQL"))
+        Assert.Equal("IF(x>1,'abc','2024-03-15')", Varias.FormatarCondicaoSQL("x>1", "abc", "2024-03-15", "MYSQL"))
     End Sub
 
     <Fact>

@@ -84,6 +84,8 @@ Public Class OpenDBTests
             Assert.Equal("Bruno", Combo.Text)
             Comp.SetaCombo(Combo, "An", True)
             Assert.Equal(0, Combo.SelectedIndex)
+            Comp.SetaCombo(Combo, "Carla", True)
+            Assert.Equal(-1, Combo.SelectedIndex)
         End Using
     End Sub
 
