@@ -23,7 +23,7 @@ Public Class Componentes
 
     Public Sub SetaCombo(ByVal Controle As ComboBox, ByVal Procura As String, ByVal Texto As Boolean, Optional ByVal Focar As Boolean = False)
         Try
-            Dim i As Double
+            Dim i As Integer
             Controle.SelectedIndex = -1
             If Texto = False Then
                 ' Procura is matched against ValueMember, not the shown text.
@@ -36,9 +36,9 @@ Public Class Componentes
                 For i = 0 To Controle.Items.Count - 1
                     ' Each item is selected in turn so Controle.Text yields its display text for
                     ' the prefix test. Selection-change events fire for every item tried.
-                    Controle.SelectedIndex = CInt(i)
+                    Controle.SelectedIndex = i
                     If Mid(Controle.Text, 1, Len(Procura)) = Procura Then
-                        Controle.SelectedIndex = CInt(i)
+                        Controle.SelectedIndex = i
                         Exit For
                     End If
                 Next i

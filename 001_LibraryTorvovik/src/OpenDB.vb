@@ -110,7 +110,6 @@ Public Class OpenDB
     ''' </summary>
     Public Function ConsultarRegistros(ByVal SQL As String, Optional ByVal Parametros As String() = Nothing, Optional ByVal Valores As String() = Nothing) As DataSet
 
-        Dim cnnConexao As New OdbcConnection()
         Try
             If pPermacerAberto = False Then
                 AbrirConexao()
@@ -171,7 +170,6 @@ Public Class OpenDB
     ''' </summary>
     Public Function ConsultarRegistrosTable(ByVal SQL As String, Optional ByVal Parametros As String() = Nothing, Optional ByVal Valores As String() = Nothing) As OdbcDataAdapter
 
-        Dim cnnConexao As New OdbcConnection()
         Try
             If pPermacerAberto = False Then
                 AbrirConexao()
@@ -227,7 +225,6 @@ Public Class OpenDB
     ''' </summary>
     Private Function GetDataReader(ByVal consulta As String) As OdbcDataReader
 
-        Dim cnnConexao As New OdbcConnection()
         Try
             If pPermacerAberto = False Then
                 AbrirConexao()

@@ -588,7 +588,7 @@ Public Class funcoes
     ''' </summary>
     Function ENumero(ByVal Keyascii As Short) As Short
         ENumero = 0
-        If InStr("1234567890", Chr((Keyascii))) = 0 Then
+        If InStr("1234567890", Chr(Keyascii)) = 0 Then
             ENumero = 0
         Else
             ENumero = Keyascii
