@@ -1,6 +1,6 @@
 Imports System.IO
 Public Class Form1
-    Dim frag As Integer = 1
+    Dim flag As Integer = 1
     Dim dt As DataTable
     Dim senhatxt As String
     Dim logintxt As String
@@ -10,30 +10,30 @@ Public Class Form1
     Dim pastaxml As String
     Dim pastaxmlcanc As String
     Dim xweburl As String
-    Dim fragmult As Integer = 0
+    Dim flagmult As Integer = 0
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
-            frag = 0
+            flag = 0
             Call enviarxml()
         Catch ex As Exception
         End Try
 
         Try
-            frag = 0
+            flag = 0
             Call enviarxmlcandest()
         Catch ex As Exception
         End Try
 
-        If fragmult = 1 Then
+        If flagmult = 1 Then
             Try
-                frag = 0
+                flag = 0
                 Call enviarxmlmlt()
             Catch ex As Exception
             End Try
 
             Try
-                frag = 0
+                flag = 0
                 Call enviarxmlcandestmult()
             Catch ex As Exception
             End Try
@@ -42,7 +42,7 @@ Public Class Form1
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        frag = 1
+        flag = 1
         If arquivosenviados <> "" Then
             ListBox1.Items.Add("XML ENVIAD0:" & Now())
             ListBox1.Items.Add(arquivosenviados)
@@ -65,7 +65,7 @@ Public Class Form1
     Private Sub Timerweb_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timerweb.Tick
         Try
 
-            If frag = 1 Then
+            If flag = 1 Then
                 BackgroundWorker1.RunWorkerAsync()
             End If
 
@@ -109,10 +109,10 @@ Public Class Form1
                 xmlenviar = xmlenviar & "<xid>" & vett(1) & "</xid>" & vbNewLine
                 xmlenviar = xmlenviar & "<xcnpj>" & vett(0) & "</xcnpj>" & vbNewLine
                 xmlenviar = xmlenviar & "</cadastro>" & vbNewLine
-                Dim rrr = serverftp.opergrupo("", xmlenviar, "nomearq.txt")
-                If rrr <> "" Then
+                Dim resposta = serverftp.opergrupo("", xmlenviar, "nomearq.txt")
+                If resposta <> "" Then
                     Dim xmlcad As New Xml.XmlDocument
-                    xmlcad.LoadXml(rrr)
+                    xmlcad.LoadXml(resposta)
 
                     Dim pastaweb As String = xmlcad.SelectSingleNode("cadastro").ChildNodes(0).InnerText
                     Dim urlweb As String = xmlcad.SelectSingleNode("cadastro").ChildNodes(1).InnerText
@@ -174,15 +174,15 @@ Public Class Form1
                     xmlenviar0 = xmlenviar0 & "<xid>" & vett(1) & "</xid>" & vbNewLine
                     xmlenviar0 = xmlenviar0 & "<xcnpj>" & vett(0) & "</xcnpj>" & vbNewLine
                     xmlenviar0 = xmlenviar0 & "</cadastro>" & vbNewLine
-                    Dim rrr = serverftp.opergrupo("", xmlenviar0, "nomearq.txt")
+                    serverftp.opergrupo("", xmlenviar0, "nomearq.txt")
                 Loop
                 res5.Close()
                 If linha1 <> vbNullString Then
-                    fragmult = 1
+                    flagmult = 1
                     btnmais.Enabled = False
 
                 Else
-                    fragmult = 0
+                    flagmult = 0
                 End If
                 res5.Close()
             End If
@@ -218,12 +218,12 @@ Public Class Form1
                 End If
             Catch ex As Exception
             End Try
-            frag = 1
+            flag = 1
         Catch ex As Exception
             txtsenha.Enabled = True
             txtlogin.Enabled = True
             txtpasta.Enabled = True
-            frag = 0
+            flag = 0
         End Try
         Me.Hide()
     End Sub
@@ -247,7 +247,6 @@ Public Class Form1
 
     Private Sub enviarxml()
 
-        Dim consiste As New LibraryTorvovik.funcoes 'objeto criptografar
 
         Dim enviaxml As New webxml.opinfofile.servtorvoviknet
         Dim vret As String
@@ -258,31 +257,29 @@ Public Class Form1
         Dim fileContent As Byte()
         Dim ftpRest As System.Net.FtpWebRequest
         Dim strmStream As System.IO.Stream
-        Dim dest As String = ""
 
         Try
             arquivosenviados = ""
             For Each fi In arquivos
-                ftpRest = CType(System.Net.FtpWebRequest.Create(xweburl & "/" & pastaweb & "/" & fi.Name.ToString() & ""), System.Net.FtpWebRequest)
+                ftpRest = CType(System.Net.FtpWebRequest.Create(xweburl & "/" & pastaweb & "/" & fi.Name), System.Net.FtpWebRequest)
                 ftpRest.Credentials = New System.Net.NetworkCredential(logintxt, senhatxt)
                 ftpRest.Method = System.Net.WebRequestMethods.Ftp.UploadFile
-                fileContent = System.IO.File.ReadAllBytes(pastaxml & "\" & fi.Name.ToString())
+                fileContent = System.IO.File.ReadAllBytes(pastaxml & "\" & fi.Name)
                 strmStream = ftpRest.GetRequestStream()
                 strmStream.Write(fileContent, 0, fileContent.Length)
                 strmStream.Close()
                 strmStream.Dispose()
                 Try
-                    vret = enviaxml.operinfo("autentica", pastaweb, fi.Name.ToString)
+                    vret = enviaxml.operinfo("autentica", pastaweb, fi.Name)
                     If vret <> "" Then
-                        Dim fiori As New System.IO.FileInfo(arquivosenviados & fi.Name.ToString())
                         If fi.Length = CInt(vret) Then
-                            arquivosenviados = arquivosenviados & fi.Name.ToString() & vbNewLine
+                            arquivosenviados = arquivosenviados & fi.Name & vbNewLine
                             If Dir(pastaxml & "\backup", vbNormal) = "" Then
                                 System.IO.Directory.CreateDirectory(pastaxml & "\backup")
-                                FileCopy(fi.FullName, pastaxml & "\backup\" & fi.Name.ToString())
+                                FileCopy(fi.FullName, pastaxml & "\backup\" & fi.Name)
                                 Kill(fi.FullName)
                             Else
-                                FileCopy(fi.FullName, pastaxml & "\backup\" & fi.Name.ToString())
+                                FileCopy(fi.FullName, pastaxml & "\backup\" & fi.Name)
                                 Kill(fi.FullName)
                             End If
                         End If
@@ -297,7 +294,6 @@ Public Class Form1
         End Try
     End Sub
     Private Sub enviarxmlcandest()
-        Dim consiste As New LibraryTorvovik.funcoes 'objeto criptografar
         Dim enviaxml As New webxml.opinfofile.servtorvoviknet
         Dim vret As String
         Dim dirinfo As New System.IO.DirectoryInfo(pastaxmlcanc & "\")
@@ -307,31 +303,29 @@ Public Class Form1
         Dim fileContent As Byte()
         Dim ftpRest As System.Net.FtpWebRequest
         Dim strmStream As System.IO.Stream
-        Dim dest As String = ""
 
         Try
             arquivoscandest = ""
             For Each fi In arquivos
-                ftpRest = CType(System.Net.FtpWebRequest.Create(xweburl & "/" & pastaweb & "/" & fi.Name.ToString() & ""), System.Net.FtpWebRequest)
+                ftpRest = CType(System.Net.FtpWebRequest.Create(xweburl & "/" & pastaweb & "/" & fi.Name), System.Net.FtpWebRequest)
                 ftpRest.Credentials = New System.Net.NetworkCredential(logintxt, senhatxt)
                 ftpRest.Method = System.Net.WebRequestMethods.Ftp.UploadFile
-                fileContent = System.IO.File.ReadAllBytes(pastaxmlcanc & "\" & fi.Name.ToString())
+                fileContent = System.IO.File.ReadAllBytes(pastaxmlcanc & "\" & fi.Name)
                 strmStream = ftpRest.GetRequestStream()
                 strmStream.Write(fileContent, 0, fileContent.Length)
                 strmStream.Close()
                 strmStream.Dispose()
                 Try
-                    vret = enviaxml.operinfo("autentica", pastaweb, fi.Name.ToString)
+                    vret = enviaxml.operinfo("autentica", pastaweb, fi.Name)
                     If vret <> "" Then
-                        Dim fiori As New System.IO.FileInfo(arquivoscandest & fi.Name.ToString())
                         If fi.Length = CInt(vret) Then
-                            arquivoscandest = arquivoscandest & fi.Name.ToString() & vbNewLine
+                            arquivoscandest = arquivoscandest & fi.Name & vbNewLine
                             If Dir(pastaxml & "\backup", vbNormal) = "" Then
                                 System.IO.Directory.CreateDirectory(pastaxmlcanc & "\backup")
-                                FileCopy(fi.FullName, pastaxmlcanc & "\backup\" & fi.Name.ToString())
+                                FileCopy(fi.FullName, pastaxmlcanc & "\backup\" & fi.Name)
                                 Kill(fi.FullName)
                             Else
-                                FileCopy(fi.FullName, pastaxmlcanc & "\backup\" & fi.Name.ToString())
+                                FileCopy(fi.FullName, pastaxmlcanc & "\backup\" & fi.Name)
                                 Kill(fi.FullName)
                             End If
                         End If
@@ -346,7 +340,6 @@ Public Class Form1
         End Try
     End Sub
     Private Sub gravar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles gravar.Click
-        Dim consiste As New LibraryTorvovik.funcoes 'objeto criptografar
         Dim sn As String = "configxml.txt"
         Dim fs As FileStream = File.Create(sn)
         Dim info As String = txtcnpj.Text & "#0#url#login#xsenha#" & pxml.Text & "#" & pxmlcanc.Text
@@ -358,7 +351,7 @@ Public Class Form1
         txtpasta.Enabled = False
         pxml.Enabled = False
         pxmlcanc.Enabled = False
-        frag = 1
+        flag = 1
         MsgBox("reiniciando as configurações")
         Call Process.Start("criaratalho.vbs")
         Call Shell(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "webxml.exe"), AppWinStyle.NormalFocus)
@@ -424,7 +417,6 @@ Public Class Form1
     End Sub
 
     Private Sub enviarxmlmlt()
-        Dim consiste As New LibraryTorvovik.funcoes 'objeto criptografar
         Dim enviaxml As New webxml.opinfofile.servtorvoviknet
         Dim vret As String
         Dim pastaxml As String
@@ -450,32 +442,30 @@ Public Class Form1
                 Dim fileContent As Byte()
                 Dim ftpRest As System.Net.FtpWebRequest
                 Dim strmStream As System.IO.Stream
-                Dim dest As String = ""
                 Try
                     arquivosenviados = ""
                     For Each fi In arquivos
-                        ftpRest = CType(System.Net.FtpWebRequest.Create(xweburl & "/" & loginweb & "/" & fi.Name.ToString() & ""), System.Net.FtpWebRequest)
+                        ftpRest = CType(System.Net.FtpWebRequest.Create(xweburl & "/" & loginweb & "/" & fi.Name), System.Net.FtpWebRequest)
                         ftpRest.Credentials = New System.Net.NetworkCredential(logintxt, senhatxt)
                         ftpRest.Method = System.Net.WebRequestMethods.Ftp.UploadFile
-                        fileContent = System.IO.File.ReadAllBytes(pastaxml & "\" & fi.Name.ToString())
+                        fileContent = System.IO.File.ReadAllBytes(pastaxml & "\" & fi.Name)
                         strmStream = ftpRest.GetRequestStream()
                         strmStream.Write(fileContent, 0, fileContent.Length)
                         strmStream.Close()
                         strmStream.Dispose()
                         Try
-                            vret = enviaxml.operinfo("autentica", loginweb, fi.Name.ToString)
+                            vret = enviaxml.operinfo("autentica", loginweb, fi.Name)
                             If vret <> "" Then
-                                Dim fiori As New System.IO.FileInfo(fi.Name.ToString())
                                 If fi.Length = CInt(vret) Then
                                     If Dir(loginweb & "\backup", vbNormal) = "" Then
                                         System.IO.Directory.CreateDirectory(pastaxml & "\backup")
-                                        FileCopy(fi.FullName, pastaxml & "\backup\" & fi.Name.ToString())
+                                        FileCopy(fi.FullName, pastaxml & "\backup\" & fi.Name)
                                         Kill(fi.FullName)
                                     Else
-                                        FileCopy(fi.FullName, pastaxml & "\backup\" & fi.Name.ToString())
+                                        FileCopy(fi.FullName, pastaxml & "\backup\" & fi.Name)
                                         Kill(fi.FullName)
                                     End If
-                                    arquivosenviados = arquivosenviados & fi.Name.ToString() & vbNewLine
+                                    arquivosenviados = arquivosenviados & fi.Name & vbNewLine
                                 End If
                             End If
                         Catch ex As Exception
@@ -494,7 +484,6 @@ Public Class Form1
 
 
     Private Sub enviarxmlcandestmult()
-        Dim consiste As New LibraryTorvovik.funcoes 'objeto criptografar
         Dim vret As String
         Dim pastaxmlcanc As String
         Dim loginweb As String = ""
@@ -515,37 +504,34 @@ Public Class Form1
                 Dim arquivos As System.IO.FileInfo() = dirinfo.GetFiles("*.xml")
 
                 Dim enviaxml As New webxml.opinfofile.servtorvoviknet
-                Dim vret2 As String
                 Dim fileContent As Byte()
                 Dim ftpRest As System.Net.FtpWebRequest
                 Dim strmStream As System.IO.Stream
-                Dim dest As String = ""
 
                 Try
                     arquivoscandest = ""
                     For Each fi In arquivos
-                        ftpRest = CType(System.Net.FtpWebRequest.Create(xweburl & "/" & loginweb & "/" & fi.Name.ToString() & ""), System.Net.FtpWebRequest)
+                        ftpRest = CType(System.Net.FtpWebRequest.Create(xweburl & "/" & loginweb & "/" & fi.Name), System.Net.FtpWebRequest)
                         ftpRest.Credentials = New System.Net.NetworkCredential(logintxt, senhatxt)
                         ftpRest.Method = System.Net.WebRequestMethods.Ftp.UploadFile
-                        fileContent = System.IO.File.ReadAllBytes(pastaxmlcanc & "\" & fi.Name.ToString())
+                        fileContent = System.IO.File.ReadAllBytes(pastaxmlcanc & "\" & fi.Name)
                         strmStream = ftpRest.GetRequestStream()
                         strmStream.Write(fileContent, 0, fileContent.Length)
                         strmStream.Close()
                         strmStream.Dispose()
                         Try
-                            vret2 = enviaxml.operinfo("autentica", loginweb, fi.Name.ToString)
-                            If vret2 <> "" Then
-                                Dim fiori As New System.IO.FileInfo(fi.Name.ToString())
-                                If fi.Length = CInt(vret2) Then
+                            vret = enviaxml.operinfo("autentica", loginweb, fi.Name)
+                            If vret <> "" Then
+                                If fi.Length = CInt(vret) Then
                                     If Dir(pastaxmlcanc & "\backup", vbNormal) = "" Then
                                         System.IO.Directory.CreateDirectory(pastaxmlcanc & "\backup")
-                                        FileCopy(fi.FullName, pastaxmlcanc & "\backup\" & fi.Name.ToString())
+                                        FileCopy(fi.FullName, pastaxmlcanc & "\backup\" & fi.Name)
                                         Kill(fi.FullName)
                                     Else
-                                        FileCopy(fi.FullName, pastaxmlcanc & "\backup\" & fi.Name.ToString())
+                                        FileCopy(fi.FullName, pastaxmlcanc & "\backup\" & fi.Name)
                                         Kill(fi.FullName)
                                     End If
-                                    arquivoscandest = arquivoscandest & fi.Name.ToString() & vbNewLine
+                                    arquivoscandest = arquivoscandest & fi.Name & vbNewLine
                                 End If
                             End If
                         Catch ex As Exception

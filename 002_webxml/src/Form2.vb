@@ -81,7 +81,6 @@ Public Class Form2
 
     Private Sub btnmais_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnmais.Click
         Dim config As System.IO.StreamWriter
-        Dim m As New LibraryTorvovik.funcoes
         Dim pcnpj As String = ""
         Dim fs As FileStream
 
@@ -139,7 +138,7 @@ Public Class Form2
 
         ' Starts a new instance from the program folder with normal focus. End then stops this
         ' process at once, so the new one rereads the saved companies.
-        Shell(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "webxml.exe"), 1)
+        Shell(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "webxml.exe"), AppWinStyle.NormalFocus)
         End
     End Sub
 
